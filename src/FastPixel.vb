@@ -4,11 +4,13 @@
 ''' </summary>
 Public Class FastPixel
     Private ReadOnly _bitmap As Bitmap
+    Private ReadOnly _width As Integer
     Private _data As BitmapData
     Private _pixels() As Integer
 
     Public Sub New(ByVal bitmap As Bitmap)
         _bitmap = bitmap
+        _width = bitmap.Width
         ReDim _pixels(bitmap.Width * bitmap.Height - 1)
     End Sub
 
@@ -25,16 +27,17 @@ Public Class FastPixel
     End Sub
 
     Public Sub SetPixel(ByVal x As Integer, ByVal y As Integer, ByVal colour As Color)
-        _pixels(y * _bitmap.Width + x) = colour.ToArgb()
+        _pixels(y * _width + x) = colour.ToArgb()
     End Sub
 
     Public Function GetPixel(ByVal x As Integer, ByVal y As Integer) As Color
-        Return Color.FromArgb(_pixels(y * _bitmap.Width + x))
+        Return Color.FromArgb(_pixels(y * _width + x))
     End Function
 
     Public Sub Clear(ByVal colour As Color)
+        Dim argb As Integer = colour.ToArgb()
         For i As Integer = 0 To _pixels.Length - 1
-            _pixels(i) = colour.ToArgb()
+            _pixels(i) = argb
         Next
     End Sub
 End Class
