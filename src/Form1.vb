@@ -63,6 +63,7 @@ Public Class Form1
 
         tt = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         Dim tresultado As Single = (tt + (DateTime.Now.Millisecond / 1000)) - tm
+        If tresultado < 0 Then tresultado += 3600 ' A run past the top of an hour wraps the minute and second stamps.
         ' Frames divided by elapsed seconds: 250 frames in 4 s reads 62.50 Fps. The divisor must
         ' match the loop's frame count. A zero elapsed time gives Infinity, not an exception.
         Label1.Text = tresultado.ToString("N2") & " sec - " & (250 / tresultado).ToString("N2") & " Fps"
@@ -92,7 +93,7 @@ Public Class Form1
 
         nPuntos = 1
         Do
-            ncolor = Rnd() * 5
+            ncolor = Int(Rnd() * 5)
             Select Case ncolor
                 Case 0 : cIterar(nPuntos) = Color.White
                 Case 1 : cIterar(nPuntos) = Color.Blue
@@ -152,6 +153,7 @@ Public Class Form1
 
         t = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         t = (t + (DateTime.Now.Millisecond / 1000)) - tm
+        If t < 0 Then t += 3600
         Label3.Text = t.ToString("N2") & " sec - " & (250 / t).ToString("N2") & " Fps"
         Label3.ForeColor = Color.DarkGreen
     End Sub
@@ -260,6 +262,7 @@ Public Class Form1
 
         t = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         t = (t + (DateTime.Now.Millisecond / 1000)) - tm
+        If t < 0 Then t += 3600
         Label2.Text = t.ToString("N2") & " sec - " & (1000 / t).ToString("N2") & " Fps"
         Label2.ForeColor = Color.DarkGreen
     End Sub
@@ -371,6 +374,7 @@ Public Class Form1
 
         t = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         t = (t + (DateTime.Now.Millisecond / 1000)) - tm
+        If t < 0 Then t += 3600
         Label4.Text = t.ToString("N2") & " sec - " & (1000 / t).ToString("N2") & " Fps"
         Label4.ForeColor = Color.DarkGreen
 
@@ -522,9 +526,9 @@ Public Class Form1
                             y = JMAX
                         End If
 
-                        k = x
+                        k = Int(x)
                         k1 = k + 1
-                        l = y
+                        l = Int(y)
                         l1 = l + 1
                         fx1 = x - k
                         fx = 1 - fx1
@@ -574,7 +578,7 @@ Public Class Form1
                 For l = 1 To 5
                     For j = 1 To JMAX - 1
                         For i = 1 To IMAX - 1
-                            Vx(i, j, 0) = (Vy(i, j, 0) + Vx(i - 1, j, 0) + Vx(i + 1, j, 0) + Vx(i, j - 1, 0) + Vx(i, j + 1, 0)) \ 4
+                            Vx(i, j, 0) = (Vy(i, j, 0) + Vx(i - 1, j, 0) + Vx(i + 1, j, 0) + Vx(i, j - 1, 0) + Vx(i, j + 1, 0)) / 4
                         Next
                     Next
                 Next
@@ -636,6 +640,7 @@ Public Class Form1
 
         t = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         Dim tresultado As Double = (t + (DateTime.Now.Millisecond / 1000)) - tm
+        If tresultado < 0 Then tresultado += 3600
         Label5.Text = tresultado.ToString("N2") & " sec - " & (500 / tresultado).ToString("N2") & " Fps"
         Label5.ForeColor = Color.DarkGreen
 
@@ -678,6 +683,7 @@ Public Class Form1
 
         tt = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         Dim tresultado As Single = (tt + (DateTime.Now.Millisecond / 1000)) - tm
+        If tresultado < 0 Then tresultado += 3600
         Label6.Text = tresultado.ToString("N2") & " sec - " & (250 / tresultado).ToString("N2") & " Fps"
         Label6.ForeColor = Color.DarkGreen
 

@@ -77,6 +77,9 @@ Public Class Form1Tests
         Assert.False(pixels.Any(AddressOf IsBlack))
         Assert.True(pixels.Where(Function(c) c.R = c.G And c.G = c.B).Count() > 16384)
         Assert.True(pixels.Select(Function(c) c.ToArgb()).Distinct().Count() > 1000)
+        ' The grid starts at 100 and the brushes paint 129..255; backtracing only interpolates, so
+        ' no channel falls below 100 outside the last row and column, which blend with the padding.
+        Assert.True(pixels.Where(Function(c, n) n Mod 256 < 255 And n < 255 * 256).All(Function(c) c.R >= 100 And c.G >= 100 And c.B >= 100))
     End Sub
 
     <Fact>
