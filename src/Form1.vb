@@ -165,9 +165,9 @@ Public Class Form1
         Dim zdist, x, y, xDist, yDist, Dd, qcolor, rp As Single
 
         Dim F1, F2, F3 As Single
-        F1 = Int(10.5)
-        F2 = Int(19.5)
-        F3 = Int(24)
+        F1 = 10
+        F2 = 19
+        F3 = 24
 
         Dim NumeroGotas As Integer
         ' 30 + Rnd() * 98 rounds to 30..128, so starting positions fall within ±128 of the centre.
@@ -191,8 +191,7 @@ Public Class Form1
             ' Speeds start in -1..1 pixels per frame on each axis.
             gotas(i, 2) = ((Rnd() * 10) - (Rnd() * 10)) / 10 'velocidad en X
             gotas(i, 3) = ((Rnd() * 10) - (Rnd() * 10)) / 10  'velocidad en Y
-            ' rp lies in 3..30, giving weights of 0.6 to 6. Int drops the .5, so the colour bands
-            ' split rp at 10, 19 and 24.
+            ' rp lies in 3..30, giving weights of 0.6 to 6. The colour bands split rp at 10, 19 and 24.
             rp = (Rnd() * 27) + 3
             gotas(i, 4) = rp / 5 'peso
             Select Case True
@@ -274,9 +273,9 @@ Public Class Form1
         Dim zdist, x, y, xDist, yDist, Dd, qcolor, rp As Single
 
         Dim F1, F2, F3 As Single
-        F1 = Int(10.5)
-        F2 = Int(19.5)
-        F3 = Int(24)
+        F1 = 10
+        F2 = 19
+        F3 = 24
 
         Dim NumeroGotas As Integer
         NumeroGotas = 30 + (Rnd() * 98)
@@ -618,17 +617,16 @@ Public Class Form1
                 Next
 
                 SFP.Lock()
-                Dim kcolor As Color
                 ' px and py step by 2 up to 254, so px + 1 reaches 255, and i + 1 and j + 1 reach
                 ' 128, the padding row and column.
                 For py As Integer = 0 To 254 Step 2
                     For px As Integer = 0 To 254 Step 2
                         i = px \ 2
                         j = py \ 2
-                        SFP.SetPixel(px, py, kcolor.FromArgb(p(i, j, 0), pp(i, j, 0), ppp(i, j, 0)))
-                        SFP.SetPixel(px + 1, py, kcolor.FromArgb((p(i, j, 0) + p(i + 1, j, 0)) \ 2, (pp(i, j, 0) + pp(i + 1, j, 0)) \ 2, (ppp(i, j, 0) + ppp(i + 1, j, 0)) \ 2))
-                        SFP.SetPixel(px, py + 1, kcolor.FromArgb((p(i, j, 0) + p(i, j + 1, 0)) \ 2, (pp(i, j, 0) + pp(i, j + 1, 0)) \ 2, (ppp(i, j, 0) + ppp(i, j + 1, 0)) \ 2))
-                        SFP.SetPixel(px + 1, py + 1, kcolor.FromArgb((p(i, j, 0) + p(i + 1, j + 1, 0)) \ 2, (pp(i, j, 0) + pp(i + 1, j + 1, 0)) \ 2, (ppp(i, j, 0) + ppp(i + 1, j + 1, 0)) \ 2))
+                        SFP.SetPixel(px, py, Color.FromArgb(p(i, j, 0), pp(i, j, 0), ppp(i, j, 0)))
+                        SFP.SetPixel(px + 1, py, Color.FromArgb((p(i, j, 0) + p(i + 1, j, 0)) \ 2, (pp(i, j, 0) + pp(i + 1, j, 0)) \ 2, (ppp(i, j, 0) + ppp(i + 1, j, 0)) \ 2))
+                        SFP.SetPixel(px, py + 1, Color.FromArgb((p(i, j, 0) + p(i, j + 1, 0)) \ 2, (pp(i, j, 0) + pp(i, j + 1, 0)) \ 2, (ppp(i, j, 0) + ppp(i, j + 1, 0)) \ 2))
+                        SFP.SetPixel(px + 1, py + 1, Color.FromArgb((p(i, j, 0) + p(i + 1, j + 1, 0)) \ 2, (pp(i, j, 0) + pp(i + 1, j + 1, 0)) \ 2, (ppp(i, j, 0) + ppp(i + 1, j + 1, 0)) \ 2))
                     Next
                 Next
                 SFP.Unlock(True)
