@@ -79,8 +79,8 @@ Public Class Form1
 
         Dim c As Color
         Dim FrameTotales As Integer
-        Dim pnperl(,) As Integer
-        ReDim pnperl(500, 1)
+        Dim posPuntos(,) As Integer
+        ReDim posPuntos(500, 1)
 
         Dim FrameConstante, f, AnguloTemporalPosicionx As Single
         Dim nPuntos As Integer
@@ -130,9 +130,9 @@ Public Class Form1
             SFP.Lock()
             For nPuntos = 1 To 500
                 'For optimization reasons you can use a 'Double sin/cos tabble'
-                pnperl(nPuntos, 0) = 127 - (Math.Sin(AnguloTemporalPosicionx + (FrameConstante * rtparam(nPuntos, 0)) - Math.Cos(FrameConstante + AnguloTemporalPosicionx + f) * 4) * Math.Sin(rtparam(nPuntos, 1) * FrameConstante + f * rtparam(nPuntos, 2)) * 125)
-                pnperl(nPuntos, 1) = 127 + (Math.Sin(f + FrameConstante * rtparam(nPuntos, 3)) * Math.Cos(rtparam(nPuntos, 4) * FrameConstante + AnguloTemporalPosicionx * rtparam(nPuntos, 5) - Math.Cos(FrameConstante - AnguloTemporalPosicionx + f) * 6) * 125)
-                SFP.SetPixel(pnperl(nPuntos, 0), pnperl(nPuntos, 1), cIterar(nPuntos))
+                posPuntos(nPuntos, 0) = 127 - (Math.Sin(AnguloTemporalPosicionx + (FrameConstante * rtparam(nPuntos, 0)) - Math.Cos(FrameConstante + AnguloTemporalPosicionx + f) * 4) * Math.Sin(rtparam(nPuntos, 1) * FrameConstante + f * rtparam(nPuntos, 2)) * 125)
+                posPuntos(nPuntos, 1) = 127 + (Math.Sin(f + FrameConstante * rtparam(nPuntos, 3)) * Math.Cos(rtparam(nPuntos, 4) * FrameConstante + AnguloTemporalPosicionx * rtparam(nPuntos, 5) - Math.Cos(FrameConstante - AnguloTemporalPosicionx + f) * 6) * 125)
+                SFP.SetPixel(posPuntos(nPuntos, 0), posPuntos(nPuntos, 1), cIterar(nPuntos))
             Next
 
             'Make some kind of flash effect. Enoph with a few pixels...
@@ -162,18 +162,18 @@ Public Class Form1
         Dim bm As New Bitmap(256, 256)
         Dim SFP As New FastPixel(bm)
         Dim i, d As Integer
-        Dim zdist, x, y, xDist, yDist, Dd, qcolor, rp As Single
+        Dim zdist, x, y, xDist, yDist, Dd, peso, rp As Single
 
         Dim F1, F2, F3 As Single
         F1 = 10
         F2 = 19
         F3 = 24
 
-        Dim NumeroGotas As Integer
+        Dim RangoGotasX As Integer
         ' 30 + Rnd() * 98 rounds to 30..128, so starting positions fall within ±128 of the centre.
-        NumeroGotas = 30 + (Rnd() * 98)
-        Dim NumeroGotas2 As Integer
-        NumeroGotas2 = 30 + (Rnd() * 98)
+        RangoGotasX = 30 + (Rnd() * 98)
+        Dim RangoGotasY As Integer
+        RangoGotasY = 30 + (Rnd() * 98)
 
         Dim gotas(,) As Single
         ReDim gotas(600, 4)
@@ -186,8 +186,8 @@ Public Class Form1
         gotas(0, 4) = 1200 'Gravity
 
         For i = 1 To 600  'nº gotas
-            gotas(i, 0) = (Rnd() * NumeroGotas) - (Rnd() * NumeroGotas)
-            gotas(i, 1) = (Rnd() * NumeroGotas2) - (Rnd() * NumeroGotas2)
+            gotas(i, 0) = (Rnd() * RangoGotasX) - (Rnd() * RangoGotasX)
+            gotas(i, 1) = (Rnd() * RangoGotasY) - (Rnd() * RangoGotasY)
             ' Speeds start in -1..1 pixels per frame on each axis.
             gotas(i, 2) = ((Rnd() * 10) - (Rnd() * 10)) / 10 'velocidad en X
             gotas(i, 3) = ((Rnd() * 10) - (Rnd() * 10)) / 10  'velocidad en Y
@@ -208,7 +208,7 @@ Public Class Form1
 
         Dim tm As Double
         Dim t As Double
-        Dim xacum, zacum As Single
+        Dim xacum, yacum As Single
         Dim pt, nFrame As Integer
         tm = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         tm = tm + (DateTime.Now.Millisecond / 1000)
@@ -218,10 +218,10 @@ Public Class Form1
             SFP.Clear(Color.Black) 'I reuse fastpixel code. Much faster, less code written and more comfortable. Before i made 4 lines of code, just for clear the NG screen.
             For i = 1 To 600  'nº gotas
                 xacum = 0
-                zacum = 0
+                yacum = 0
                 x = gotas(i, 0)
                 y = gotas(i, 1)
-                qcolor = gotas(i, 4)
+                peso = gotas(i, 4)
                 ' Positions are updated in place, so particles with a lower index have already
                 ' moved this frame when particle i sums its forces.
                 For d = 1 To 600
@@ -232,18 +232,18 @@ Public Class Form1
                         Dd = (xDist * xDist) + (yDist * yDist)
                         ' Two particles at the same spot give Dd = 0. Single division then yields
                         ' Infinity or NaN rather than an exception.
-                        zdist = (2.9 * gotas(d, 4) * qcolor) / Dd
+                        zdist = (2.9 * gotas(d, 4) * peso) / Dd
                         ' The running sum is scaled on every step, so a term added early is damped
                         ' once for each later d. The term from d = 1 ends up multiplied by
                         ' 0.95^599, so the last few dozen particles dominate the total.
                         xacum = (xacum - (xDist * zdist)) * 0.95
-                        zacum = (zacum - (yDist * zdist)) * 0.95
+                        yacum = (yacum - (yDist * zdist)) * 0.95
                     End If
                 Next
                 ' Dividing by 600 keeps the summed pull small per frame; the new velocity then
                 ' moves the particle once.
                 gotas(i, 2) = gotas(i, 2) + xacum / 600
-                gotas(i, 3) = gotas(i, 3) + zacum / 600
+                gotas(i, 3) = gotas(i, 3) + yacum / 600
                 gotas(i, 0) = x + gotas(i, 2)
                 gotas(i, 1) = y + gotas(i, 3)
                 ' The screen origin is the bitmap centre. Int rounds down, so an x of -3.4 lands
@@ -270,17 +270,17 @@ Public Class Form1
         Dim bm As New Bitmap(256, 256)
         Dim SFP As New FastPixel(bm)
         Dim i, d As Integer
-        Dim zdist, x, y, xDist, yDist, Dd, qcolor, rp As Single
+        Dim zdist, x, y, xDist, yDist, Dd, peso, rp As Single
 
         Dim F1, F2, F3 As Single
         F1 = 10
         F2 = 19
         F3 = 24
 
-        Dim NumeroGotas As Integer
-        NumeroGotas = 30 + (Rnd() * 98)
-        Dim NumeroGotas2 As Integer
-        NumeroGotas2 = 30 + (Rnd() * 98)
+        Dim RangoGotasX As Integer
+        RangoGotasX = 30 + (Rnd() * 98)
+        Dim RangoGotasY As Integer
+        RangoGotasY = 30 + (Rnd() * 98)
 
         Dim gotas(,) As Single
         ReDim gotas(600, 4)
@@ -293,8 +293,8 @@ Public Class Form1
         gotas(0, 4) = 1200 'Gravity
 
         For i = 1 To 600  'nº gotas 600 fixed
-            gotas(i, 0) = (Rnd() * NumeroGotas) - (Rnd() * NumeroGotas)
-            gotas(i, 1) = (Rnd() * NumeroGotas2) - (Rnd() * NumeroGotas2)
+            gotas(i, 0) = (Rnd() * RangoGotasX) - (Rnd() * RangoGotasX)
+            gotas(i, 1) = (Rnd() * RangoGotasY) - (Rnd() * RangoGotasY)
 
             gotas(i, 2) = ((Rnd() * 10) - (Rnd() * 10)) / 10 'speed vx
             gotas(i, 3) = ((Rnd() * 10) - (Rnd() * 10)) / 10  'speed vy
@@ -317,7 +317,7 @@ Public Class Form1
         Dim tm As Double
         Dim t As Double
 
-        Dim xacum, zacum As Single
+        Dim xacum, yacum As Single
         Dim pt, nFrame As Integer
 
         tm = DateTime.Now.Second + (DateTime.Now.Minute * 60)
@@ -327,24 +327,24 @@ Public Class Form1
 
             For i = 1 To 600  'nº gotas
                 xacum = 0
-                zacum = 0
+                yacum = 0
                 x = gotas(i, 0)
                 y = gotas(i, 1)
-                qcolor = gotas(i, 4)
+                peso = gotas(i, 4)
                 For d = 1 To 600
                     If i <> d Then
 
                         xDist = x - gotas(d, 0)
                         yDist = y - gotas(d, 1)
                         Dd = (xDist * xDist) + (yDist * yDist)
-                        zdist = (2.9 * gotas(d, 4) * qcolor) / Dd
+                        zdist = (2.9 * gotas(d, 4) * peso) / Dd
                         xacum = (xacum - (xDist * zdist)) * 0.95
-                        zacum = (zacum - (yDist * zdist)) * 0.95
+                        yacum = (yacum - (yDist * zdist)) * 0.95
                     End If
                 Next
 
                 gotas(i, 2) = gotas(i, 2) + xacum / 600
-                gotas(i, 3) = gotas(i, 3) + zacum / 600
+                gotas(i, 3) = gotas(i, 3) + yacum / 600
                 gotas(i, 0) = x + gotas(i, 2)
                 gotas(i, 1) = y + gotas(i, 3)
                 pt = 128 + Int(gotas(i, 0))
@@ -436,18 +436,18 @@ Public Class Form1
 
         Dim tm As Double
         Dim t As Double
-        Dim ang1, ang12, ang3 As Integer
+        Dim ang1, ang2, ang3 As Integer
         Dim vincw, vincw2 As Single
 
         tm = DateTime.Now.Second + (DateTime.Now.Minute * 60)
         tm = tm + (DateTime.Now.Millisecond / 1000)
             For nFrame = 0 To 499 'framequantity
                 ang1 = (nFrame * 4) Mod 360
-                ang12 = (nFrame * 2) Mod 360
+                ang2 = (nFrame * 2) Mod 360
                 ang3 = (nFrame * 3) Mod 360
 
                 vincw = siindice(ang1)
-                vincw2 = cosindice(ang12)
+                vincw2 = cosindice(ang2)
 
                 xm = 64 + vincw * nFrame / 8
                 ym = 64 + vincw2 * nFrame / 8
@@ -470,7 +470,7 @@ Public Class Form1
                         ' velocity brush above.
                         If i >= 0 And i < IMAX And j >= 0 And j < JMAX Then
                             p(i, j, 0) = 192 + siindice(ang1) * 63
-                            pp(i, j, 0) = 192 + cosindice(ang12) * 63
+                            pp(i, j, 0) = 192 + cosindice(ang2) * 63
                             ' ang1 / 2 is a Double index that is rounded to an Integer; with ang1
                             ' at most 356 it stays at or below 178.
                             ppp(i, j, 0) = 192 + cosindice(ang1 / 2) * 63
@@ -478,7 +478,7 @@ Public Class Form1
                     Next
                 Next
 
-                Dim a As Single = (siindice(ang12) * cosindice(ang1))
+                Dim a As Single = (siindice(ang2) * cosindice(ang1))
                 Dim tt As Single = (cosindice(ang1) * cosindice(ang3))
                 xm2 = 64 + a * nFrame / 9
                 ym2 = 64 + tt * nFrame / 8
@@ -499,7 +499,7 @@ Public Class Form1
                         If i >= 0 And i < IMAX And j >= 0 And j < JMAX Then
                             p(i, j, 0) = 192 + cosindice(ang1) * 63
                             pp(i, j, 0) = 192 + siindice(ang3) * 63
-                            ppp(i, j, 0) = 192 + cosindice(ang12) * 63
+                            ppp(i, j, 0) = 192 + cosindice(ang2) * 63
                         End If
                     Next
                 Next
